@@ -50,7 +50,7 @@ Public Class PlayList
         Me.ListView1.FullRowSelect = True
         small() 'set size of usercontrol
         Timer1.Enabled = False 'set timer for mark up scrolling
-        Timer1.Interval = 100
+        Timer1.Interval = setTimer
     End Sub
 
     Private Sub btAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btAdd.Click
@@ -399,6 +399,7 @@ Public Class PlayList
         End Get
         Set(value As Integer)
             setTimer = value
+            Timer1.Interval = value
         End Set
     End Property
 
