@@ -48,7 +48,7 @@ Public Class PlayList
         Me.ListView1.BorderStyle = BorderStyle.FixedSingle 'set boder style
         Me.ListView1.MultiSelect = True 'set multiselect item in listview
         Me.ListView1.FullRowSelect = True
-        small() 'set size of usercontrol
+        PlaylistSize = sizePlaylist 'set size of usercontrol
         Timer1.Enabled = False 'set timer for mark up scrolling
         Timer1.Interval = setTimer
     End Sub
