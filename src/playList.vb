@@ -108,6 +108,12 @@ Public Class PlayList
         Dim UserConfirm As DialogResult = MessageBox.Show("Are you sure ?", "Remove", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question) 'if confirm as yes that will remove
         ' Only Yes removes items; No and Cancel leave the list unchanged.
         If UserConfirm = Windows.Forms.DialogResult.Yes Then
+            ' As before a sort: put the scrolling title back and forget its row before rows move.
+            Try
+                ListView1.Items(cek).SubItems(1).Text = stringSebelumnya
+            Catch ex As Exception
+            End Try
+            cek = -1
             For Each item As ListViewItem In ListView1.SelectedItems 'loop item as long condition is true means listview1 have selected item more than one
                 ListView1.Items.Remove(item) 'remove every item if valid
                 i = i - 1
@@ -266,6 +272,7 @@ Public Class PlayList
 
         Me.ListView1.Items.Clear()
         i = 0
+        cek = -1 'no row scrolls in the new list
     End Function
 
     Public Function save()
