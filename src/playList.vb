@@ -25,7 +25,7 @@ Public Class PlayList
     Private LItem As ListViewItem
     Private gerak As String = "" 'declare string
     Private namafile As String
-    Private gerak2 As String 'declare string
+    Private gerak2 As String = " " 'declare string; one space, so the timer has text to turn before any row scrolls
     Dim cek As Integer = -1 'declare cek integer
     Private state As Boolean = False
     Private lvIndex As Integer
