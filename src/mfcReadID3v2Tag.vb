@@ -8,10 +8,15 @@ Public Class mfcReadID3v2Tag
 
     Public Shared Function ReadID3v2Tag(ByVal path As String) As mcTrack
         Dim track As New mcTrack
-        Dim b() As Byte = File.ReadAllBytes(path)
-        If b.Length < 10 OrElse Encoding.ASCII.GetString(b, 0, 3) <> "ID3" Then Return track
+        ' Only the tag is read: its 10-byte header, then the size that the header gives.
+        Dim b(9) As Byte
+        Using f As FileStream = File.OpenRead(path)
+            If f.Read(b, 0, 10) < 10 OrElse Encoding.ASCII.GetString(b, 0, 3) <> "ID3" Then Return track
+            ReDim Preserve b(9 + SyncSafe(b, 6))
+            f.Read(b, 10, b.Length - 10)
+        End Using
         Dim version As Integer = b(3)
-        Dim tagEnd As Integer = Math.Min(b.Length, 10 + SyncSafe(b, 6))
+        Dim tagEnd As Integer = b.Length
         Dim pos As Integer = 10
         ' Extended header: its size counts itself in 2.4, not in 2.3.
         If (b(5) And &H40) <> 0 Then
