@@ -65,8 +65,8 @@ Public Class Mp3Class
                 Dim samplesPerFrame As Integer = If(version = 3, 1152, 576)
                 ' The Xing header follows the side information.
                 Dim xing As Integer = pos + 4 + If(version = 3, If(mono, 17, 32), If(mono, 9, 17))
-                If xing + 12 <= b.Length AndAlso (Encoding.ASCII.GetString(b, xing, 4) = "Xing" Or Encoding.ASCII.GetString(b, xing, 4) = "Info") _
-                    AndAlso (b(xing + 7) And 1) <> 0 Then
+                Dim marker As String = If(xing + 12 <= b.Length, Encoding.ASCII.GetString(b, xing, 4), "")
+                If (marker = "Xing" Or marker = "Info") AndAlso (b(xing + 7) And 1) <> 0 Then
                     seconds = CDbl(mfcReadID3v2Tag.BigEndian(b, xing + 8, 4)) * samplesPerFrame / sampleRate
                 Else
                     seconds = audioBytes * 8 / bitrate
