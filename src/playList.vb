@@ -113,8 +113,10 @@ Public Class PlayList
                 ListView1.Items(cek).SubItems(1).Text = stringSebelumnya
             Catch ex As Exception
             End Try
-            cek = -1
             For Each item As ListViewItem In ListView1.SelectedItems 'loop item as long condition is true means listview1 have selected item more than one
+                ' Removing a row raises SelectedIndexChanged, which picks another selected row to
+                ' scroll; forget it again before rows move.
+                cek = -1
                 ListView1.Items.Remove(item) 'remove every item if valid
                 i = i - 1
             Next

@@ -200,11 +200,12 @@ Public Class PlayListTests
     <Fact>
     Public Sub NoTitleIsLeftBehindByARemovedOrClearedScrollingRow()
         ShowHost()
-        AddWaves("a", "b", "c")
-        list.ListView1.Items(1).Selected = True
+        AddWaves("a", "b", "c", "d")
+        list.ListView1.Items(0).Selected = True
+        list.ListView1.Items(2).Selected = True
         Assert.True(Answer(AddressOf list.btRemove.PerformClick, "Yes"))
         list.ListView1.Items(0).Selected = True
-        Assert.Equal({"a", "c"}, Column(1))
+        Assert.Equal({"b", "d"}, Column(1))
         list.Button3.PerformClick()
         AddWaves("d", "e")
         list.ListView1.Items(1).Selected = True
