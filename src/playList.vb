@@ -454,6 +454,7 @@ Public Class PlayList
     End Function
 
     Public Function getTitle()
+        If getIndex() = cek Then Return stringSebelumnya 'the scrolling row shows turned text, so give its title
         If prev Then
             Return ListView1.Items.Item(Index).SubItems(1).Text
         ElseIf rev Then

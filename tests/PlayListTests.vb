@@ -193,6 +193,8 @@ Public Class PlayListTests
         Dim title As ListViewItem.ListViewSubItem = list.ListView1.Items(0).SubItems(1)
         Pump(5, Function() title.Text <> "abc")
         Assert.Equal(padded.Substring(1) & padded(0), title.Text)
+        list.ListView1.Items(0).Focused = True
+        Assert.Equal("abc", list.getTitle())
         list.ListView1.Items(1).Selected = True
         Assert.Equal("abc", title.Text)
     End Sub
