@@ -108,7 +108,7 @@ Public Class PlayList
         Dim UserConfirm As DialogResult = MessageBox.Show("Are you sure ?", "Remove", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question) 'if confirm as yes that will remove
         ' Only Yes removes items; No and Cancel leave the list unchanged.
         If UserConfirm = Windows.Forms.DialogResult.Yes Then
-            ' As before a sort: put the scrolling title back and forget its row before rows move.
+            ' As before a sort: put the scrolling title back before rows move.
             Try
                 ListView1.Items(cek).SubItems(1).Text = stringSebelumnya
             Catch ex As Exception
