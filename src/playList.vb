@@ -74,7 +74,6 @@ Public Class PlayList
                 If Trim(layanan) = ".mp3" Or Trim(layanan) = ".wav" Then 'condition if layanan equal .mp3 or .wav then program running
                     LItem = New ListViewItem 'make a new item
                     CurrentMp3 = New Mp3Class(Item) 'get id3 from class
-                    trak = New mcTrack 'make a new track
                     trak = mfcReadID3v2Tag.ReadID3v2Tag(Item) 'add id3
 
                     i += 1
@@ -331,7 +330,6 @@ Public Class PlayList
                 i += 1
                 LItem = New ListViewItem
                 CurrentMp3 = New Mp3Class(line)
-                trak = New mcTrack
                 trak = mfcReadID3v2Tag.ReadID3v2Tag(line)
                 With LItem
                     .SubItems(0).Text = i.ToString 'set number
