@@ -67,11 +67,11 @@ Public Class PlayList
         If result = DialogResult.OK Then 'special code
             Dim Item As String 'make a string
             For Each Item In OpenFileDialog1.FileNames 'loop as long as same with item in openfile dialog
-                Dim layanan As String = Path.GetExtension(Item) 'layanan as a string that handle extension file
-                layanan = layanan.ToLower() 'convert string layanan to low case because we just handle lowcase input
+                Dim extension As String = Path.GetExtension(Item) 'extension of the file
+                extension = extension.ToLower() 'convert extension to low case because we just handle lowcase input
                 ' The extension is lowercased first, so ".MP3" is accepted; other files are
                 ' skipped and take no number.
-                If Trim(layanan) = ".mp3" Or Trim(layanan) = ".wav" Then 'condition if layanan equal .mp3 or .wav then program running
+                If Trim(extension) = ".mp3" Or Trim(extension) = ".wav" Then 'condition if extension equal .mp3 or .wav then program running
                     LItem = New ListViewItem 'make a new item
                     CurrentMp3 = New Mp3Class(Item) 'get id3 from class
                     trak = mfcReadID3v2Tag.ReadID3v2Tag(Item) 'add id3
