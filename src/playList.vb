@@ -365,10 +365,10 @@ Public Class PlayList
         Timer1.Enabled = True
         ' With MultiSelect off, selecting the random row replaces the old selection.
         ListView1.MultiSelect = False
-        Dim rapack As New System.Random
+        Dim generator As New System.Random
         ' The upper bound is exclusive, so the index is 0 to Count - 1; there must be at least one
         ' item.
-        lvIndex = rapack.Next(0, ListView1.Items.Count)
+        lvIndex = generator.Next(0, ListView1.Items.Count)
         ListView1.Items(lvIndex).Selected = True
         ListView1.Focus()
         If Me.ListView1.FocusedItem IsNot Nothing Then Me.ListView1.FocusedItem.Focused = True
