@@ -37,7 +37,7 @@ Public Class PlayList
     Private flag As Boolean = False
     Private stringPrev As Integer = -1
     Private stringSebelumnya As String
-    Private setTimer As Integer = 100 'nilai default timer untuk lari teks terjadi pada masing masing form
+    Private timerInterval As Integer = 100 'nilai default timer untuk lari teks terjadi pada masing masing form
     Private sizePlaylist As formSize = formSize.SMALL
 #End Region
 
@@ -50,7 +50,7 @@ Public Class PlayList
         Me.ListView1.FullRowSelect = True
         PlaylistSize = sizePlaylist 'set size of usercontrol
         Timer1.Enabled = False 'set timer for mark up scrolling
-        Timer1.Interval = setTimer
+        Timer1.Interval = timerInterval
     End Sub
 
     Private Sub btAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btAdd.Click
@@ -402,10 +402,10 @@ Public Class PlayList
 
     Public Property IntervalMove As Integer
         Get
-            Return setTimer
+            Return timerInterval
         End Get
         Set(value As Integer)
-            setTimer = value
+            timerInterval = value
             Timer1.Interval = value
         End Set
     End Property
